@@ -5,10 +5,6 @@ Imports iTextSharp.text.pdf
 Partial Public Class WmsOtwUpdateForm
     Inherits System.Windows.Forms.Form
 
-    Dim AlowEdt As Boolean
-    Dim AlowDel As Boolean
-    Dim AlowPrnt As Boolean
-
     Friend WithEvents NewButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents SaveButton As System.Windows.Forms.ToolStripButton
 
@@ -26,6 +22,7 @@ Partial Public Class WmsOtwUpdateForm
         transcontact.ReadOnly = AddMode < 1
         vehicleno.ReadOnly = AddMode < 1
         trantype.Enabled = AddMode >= 1
+        cmdPick.Enabled = AddMode >= 1
         corrcode.ReadOnly = AddMode < 1
         h_corrcode.Enabled = AddMode >= 1
         corrdesc.ReadOnly = True
@@ -88,10 +85,10 @@ Partial Public Class WmsOtwUpdateForm
     Private Sub ButtRefr()
         ' Every button is cleared first and then re-enabled for the current mode. Exit stays
         ' available in every mode.
-        NewButton.Enabled = False
+        cmdNew.Enabled = False
         cmdEdt.Enabled = False
         cmdDel.Enabled = False
-        SaveButton.Enabled = False
+        cmdSav.Enabled = False
         cmdRev.Enabled = False
         cmdExt.Enabled = True
         cmdPrnt.Enabled = False
@@ -100,24 +97,24 @@ Partial Public Class WmsOtwUpdateForm
         cmdSwBranch.Enabled = False
         If (AddMode = vbEmpty) Then
             cmdSwBranch.Enabled = True
-            NewButton.Enabled = AlowAdd
+            cmdNew.Enabled = AlowAdd
             ' Edit, delete and print need a loaded record (CurRec above 0) that is not cancelled,
             ' which the visible isCancel label marks.
             cmdEdt.Enabled = AlowEdt And (CurRec > 0 And isCancel.Visible = False)
             cmdDel.Enabled = AlowDel And (CurRec > 0 And isCancel.Visible = False)
             cmdPrnt.Enabled = AlowPrnt And (CurRec > 0 And isCancel.Visible = False)
-            SaveButton.Enabled = False
+            cmdSav.Enabled = False
             cmdRev.Enabled = False
             cmdExt.Enabled = True
             cmdPrev.Enabled = True
             cmdNext.Enabled = True
         Else
-            SaveButton.Enabled = True
+            cmdSav.Enabled = True
             cmdRev.Enabled = True
         End If
     End Sub
 
-    Private Sub cmdNew_Click(sender As Object, e As EventArgs) Handles NewButton.Click
+    Private Sub cmdNew_Click(sender As Object, e As EventArgs) Handles cmdNew.Click
         TabControl1.SelectedTab = TabPage1
 
         ' New works only from browse mode. A click while adding or editing is ignored.

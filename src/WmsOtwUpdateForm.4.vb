@@ -2,7 +2,7 @@ Imports System.Math
 Partial Public Class WmsOtwUpdateForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
+    Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSav.Click
         Call RefrTotal()
         misErrors = Nothing
         Dim xAction As String

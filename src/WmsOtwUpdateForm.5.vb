@@ -8,11 +8,6 @@ Imports System.Data.Common
 Partial Public Class WmsOtwUpdateForm
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' This default store is written into the Store cell of each line added with BAdd.
-    ''' </summary>
-    Private mlocacode_defa As Double
-
     Private Sub h_corrcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles h_corrcode.Click
         ' AddMode of 1 or more means the voucher is editable. Below that, lookups and grid edits
         ' are ignored.

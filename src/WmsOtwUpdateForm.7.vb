@@ -1,5 +1,4 @@
 Imports System.IO.StringReader
-Imports System.Collections.IEnumerable
 Imports System.Object
 Imports System.Data.SqlClient
 Imports MySql.Data.MySqlClient
@@ -123,7 +122,7 @@ line2:
 
     Private Sub h_refno_Click(sender As Object, e As EventArgs) Handles h_refno.Click
         If AddMode >= 1 Then
-            If trantype.Text = "PURCHASES" Then
+            If trantype.Text = "PURCHASE RETURNS" Then
                 ' A missing branch selection passes 0 through Val. The customer or vendor code
                 ' narrows the lookup.
                 refno.Text = HelpShow("WMS_GRNNO", Me.Name, vochtype.Text, "refno", Val(refbrancode.SelectedValue), corrcode.Text)
@@ -188,7 +187,7 @@ line2:
                 mQuery = "Select b.tranno,b.locacode,b.itemcode,c.refitemcode,c.itemdesc,b.pkngunit,b.qty "
                 mQuery = mQuery & "From (ictran" & sYearTag & " b "
                 mQuery = mQuery & "left join icitems" & sYearTag & " c on c.itemcode=b.itemcode) "
-                mQuery = mQuery & "where isnull(b.iscancel,0)<=0 "
+                mQuery = mQuery & "where ifnull(b.iscancel,0)<=0 "
                 mQuery = mQuery & "and b.vochtype='PRT' and b.brancode=" & Val(refbrancode.SelectedValue) & " "
                 mQuery = mQuery & "and b.vochno='" & Replace(Trim(refno.Text), "'", "''") & "' "
                 mQuery = mQuery & "order by b.tranno "
@@ -240,7 +239,7 @@ line2:
                 mQuery = "Select b.tranno,b.locacode,b.itemcode,c.refitemcode,c.itemdesc,b.pkngunit,b.qty "
                 mQuery = mQuery & "From (ictran" & sYearTag & " b "
                 mQuery = mQuery & "left join icitems" & sYearTag & " c on c.itemcode=b.itemcode) "
-                mQuery = mQuery & "where isnull(b.iscancel,0)<=0 "
+                mQuery = mQuery & "where ifnull(b.iscancel,0)<=0 "
                 mQuery = mQuery & "and b.vochtype='CSL' and b.brancode=" & Val(refbrancode.SelectedValue) & " "
                 mQuery = mQuery & "and b.vochno='" & Replace(Trim(refno.Text), "'", "''") & "' "
                 mQuery = mQuery & "order by b.tranno "
