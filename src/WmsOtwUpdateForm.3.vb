@@ -142,6 +142,8 @@ Partial Public Class WmsOtwUpdateForm
         Dim maxpd As String
         Dim tmsg
 
+        ' Errors counted by an earlier action must not stop this one.
+        misErrors = vbEmpty
         If AddMode = vbEmpty Then
             mDateV = vochdate.Value
             maxpd = ""
@@ -158,7 +160,7 @@ Partial Public Class WmsOtwUpdateForm
             If misErrors > 0 Then Exit Sub
             tmsg = MsgBox("Are You Sure, Cancel this document ?", vbYesNo, "Question")
             If tmsg = vbYes Then
-                ' The error count and message are reset only after the user confirms.
+                ' The error count and message are cleared again once the user confirms.
                 misErrors = vbEmpty
                 mErrMessage = ""
 

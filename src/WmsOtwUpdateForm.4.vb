@@ -170,7 +170,7 @@ SkipMast:
                     End If
 
                     If Len(Trim(DataGridView1.Rows(L_Sno).Cells("itemcode").Value)) <> 0 And l_pcent <> 0 Then
-                        mtranno = Val(DataGridView1.Rows(L_Sno).Cells("tranno").Value)
+                        mtranno = mtranno + 1
                         mQuery = "brancode=" & Val(brancode.Text) & " and vochtype='" & Replace(Trim(vochtype.Text), "'", "''") & "' "
                         mQuery = mQuery & "and vochno='" & Replace(Trim(vochno.Text), "'", "''") & "' "
                         mQuery = mQuery & "and tranno=" & mtranno & " "

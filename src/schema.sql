@@ -31,5 +31,6 @@ create table if not exists icitems (
 create table if not exists icloca (brancode int, locacode int, locadesc varchar(50), iscancel int, inactive int);
 create table if not exists icitembrands (brandcode int, branddesc varchar(50));
 create table if not exists adsetup (brancode int, defaloca int, postdate date);
-create table if not exists adbranches (brancode int, brandesc varchar(100));
-create table if not exists icstocktypes (stocktypecode int, stocktypedesc varchar(50));
+-- The screen selects a branch and a stock type in its lists by Val() of the code, a double.
+create table if not exists adbranches (brancode double, brandesc varchar(100));
+create table if not exists icstocktypes (stocktypecode double, stocktypedesc varchar(50));

@@ -117,3 +117,47 @@ Friend Module Support
         Application.DoEvents()
     End Sub
 End Module
+
+''' <summary>
+''' Vouchers and documents the tests start from.
+''' </summary>
+Friend Module Data
+    Friend Const Master As String = "insert into glmast (brancode,vochtype,vochno,vochdate,trantype,corrcode,stocktypecode,refbrancode,remarks,iscancel) values "
+    Friend Const Lines As String = "insert into wmstran (brancode,vochtype,vochno,tranno,locacode,itemcode,itemdesc,qty,holdqty,iscancel) values "
+
+    ''' <summary>
+    ''' Voucher WOT 000001 of branch 1: three lines, 10 in all, 1 held.
+    ''' </summary>
+    Friend ReadOnly ThreeLines() As String = {
+        Master & "(1,'WOT','000001','2026-12-01','SALES','C001',1,1,'first',0)",
+        Lines & "(1,'WOT','000001',1,1,'IT01','Steel Bolt',5,0,0),(1,'WOT','000001',2,1,'IT02','Copper Wire',3,1,0),(1,'WOT','000001',3,2,'IT01','Steel Bolt',2,0,0)"}
+
+    ''' <summary>
+    ''' GRNs G001 (of V001: a live line, a cancelled one, one with no flag), G002 (of another
+    ''' vendor), G003 (cancelled), and invoice I001 of C001 with a live and a cancelled line.
+    ''' </summary>
+    Friend ReadOnly Documents() As String = {
+        Master & "(1,'PRT','G001','2026-11-01','','V001',1,1,'',0),(1,'PRT','G002','2026-11-02','','V009',1,1,'',0),(1,'PRT','G003','2026-11-03','','V001',1,1,'',1),(1,'CSL','I001','2026-11-04','','C001',1,1,'',null)",
+        "insert into ictran values (1,'PRT','G001',1,1,'IT01','BOX',10,0),(1,'PRT','G001',2,1,'IT02','ROLL',5,1),(1,'PRT','G001',3,2,'IT02','ROLL',7,null),(1,'CSL','I001',1,1,'IT02','ROLL',3,0),(1,'CSL','I001',2,1,'IT01','BOX',4,1)"}
+
+    Friend Function StoredLines(ByVal vochno As String) As String()
+        Return Rows("select itemcode,qty,holdqty from wmstran where vochtype='WOT' and vochno='" & vochno & "' order by tranno").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0) & " " & CDec(r(1)).ToString("0.##") & "/" & CDec(r(2)).ToString("0.##"))).ToArray()
+    End Function
+
+    Friend Function GridLines(ByVal form As WmsOtwUpdateForm) As String()
+        Return form.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("itemcode").Value & " " & Val(r.Cells("qty").Value) & "/" & Val(r.Cells("holdqty").Value))).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Raises a protected event method of a control, as a mouse click or key press does.
+    ''' </summary>
+    Friend Sub Raise(ByVal target As Control, ByVal method As String, ByVal args As EventArgs)
+        target.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
+        Application.DoEvents()
+    End Sub
+
+    Friend Sub ClickCell(ByVal form As WmsOtwUpdateForm, ByVal row As Integer, ByVal column As String)
+        form.DataGridView1.CurrentCell = form.DataGridView1.Rows(row).Cells(column)
+        Raise(form.DataGridView1, "OnCellClick", New DataGridViewCellEventArgs(form.DataGridView1.Columns(column).Index, row))
+    End Sub
+End Module
