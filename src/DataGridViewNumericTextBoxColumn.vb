@@ -10,25 +10,25 @@ Public Class DataGridViewNumericTextBoxColumn
         CellTemplate = New NumericTextBoxCell
     End Sub
 
+    ''' <summary>
+    ''' The grid shares one editing box between its text columns, so the key filter lets every
+    ''' key through in the other columns.
+    ''' </summary>
+    Private Shared Sub NumericKeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        Dim grid As DataGridView = CType(sender, IDataGridViewEditingControl).EditingControlDataGridView
+        Dim column As DataGridViewNumericTextBoxColumn = TryCast(grid.Columns(grid.CurrentCell.ColumnIndex), DataGridViewNumericTextBoxColumn)
+        If column IsNot Nothing AndAlso Not (Char.IsControl(e.KeyChar) OrElse Char.IsDigit(e.KeyChar) OrElse e.KeyChar = "-"c OrElse (e.KeyChar = "."c AndAlso column.AllowDecimal)) Then
+            e.Handled = True
+        End If
+    End Sub
+
     Private Class NumericTextBoxCell
         Inherits DataGridViewTextBoxCell
 
-        Public Overrides ReadOnly Property EditType As Type
-            Get
-                Return GetType(NumericEditingControl)
-            End Get
-        End Property
-    End Class
-
-    Private Class NumericEditingControl
-        Inherits DataGridViewTextBoxEditingControl
-
-        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-            Dim column As DataGridViewNumericTextBoxColumn = EditingControlDataGridView.Columns(EditingControlDataGridView.CurrentCell.ColumnIndex)
-            If Not (Char.IsControl(e.KeyChar) OrElse Char.IsDigit(e.KeyChar) OrElse e.KeyChar = "-"c OrElse (e.KeyChar = "."c AndAlso column.AllowDecimal)) Then
-                e.Handled = True
-            End If
-            MyBase.OnKeyPress(e)
+        Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+            MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+            RemoveHandler DataGridView.EditingControl.KeyPress, AddressOf NumericKeyPress
+            AddHandler DataGridView.EditingControl.KeyPress, AddressOf NumericKeyPress
         End Sub
     End Class
 End Class

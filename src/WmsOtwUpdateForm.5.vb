@@ -58,7 +58,7 @@ Partial Public Class WmsOtwUpdateForm
             .Rows.Add(New Object() {Val(DataGridView1.Rows.Count.ToString) + 1.0})
             ' Rows.Count - 1 is the row just added, which holds only because the grid has no
             ' new-row placeholder.
-            .Rows(DataGridView1.Rows.Count - 1).Cells("locacode").Value = mlocacode_defa
+            .Rows(DataGridView1.Rows.Count - 1).Cells("locacode").Value = mlocacode_defa.ToString
         End With
         On Error GoTo 0
         DataGridView1.Focus()

@@ -297,8 +297,7 @@ Partial Public Class WmsOtwUpdateForm
                     Case "QTY"
                         ' Val reads blank or non-numeric text as 0, which passes this check.
                         If Val(DataGridView1.CurrentRow.Cells("qty").Value) < 0 Then
-                            ' This message goes to mErrMessage, not the status bar.
-                            mErrMessage = "Negative Quantity is not allowed!"
+                            txtMessage.Text = "Negative Quantity is not allowed!"
                             .CurrentCell.Selected = True
                             Beep()
                             ' Leaving here skips RefrTotal, so totals are not refreshed with a

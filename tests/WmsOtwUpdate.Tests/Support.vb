@@ -67,7 +67,7 @@ Friend Module Support
     End Sub
 
     Private Sub AnswerDialog(ByVal sender As Object, ByVal e As EventArgs)
-        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not TypeOf f Is WmsOtwUpdateForm)
         If dialog Is Nothing Then Return
         Dim reply As String = If(Replies.Count > 0, Replies.Dequeue(), Nothing)
         If dialog.GetType().Name = "MessageBoxForm" Then
