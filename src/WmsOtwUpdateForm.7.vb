@@ -50,8 +50,25 @@ line2:
     End Sub
 
     Private Sub CompanyProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompanyProfileToolStripMenuItem.Click
+        ' Writes the grid's lines to a CSV file: the header texts, then one line per row, with the
+        ' lookup button columns left out.
+        Dim dlg As New SaveFileDialog
+        dlg.Filter = "CSV files (*.csv)|*.csv"
+        dlg.FileName = Trim(vochtype.Text) & "-" & Trim(vochno.Text) & ".csv"
+        If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
 
+        Dim cols = DataGridView1.Columns.Cast(Of DataGridViewColumn).Where(Function(c) Not TypeOf c Is DataGridViewButtonColumn).ToList
+        Dim lines As New List(Of String)
+        lines.Add(String.Join(",", cols.Select(Function(c) CsvField(c.HeaderText))))
+        For Each row As DataGridViewRow In DataGridView1.Rows
+            lines.Add(String.Join(",", cols.Select(Function(c) CsvField(row.Cells(c.Index).Value & ""))))
+        Next
+        IO.File.WriteAllLines(dlg.FileName, lines)
     End Sub
+
+    Private Shared Function CsvField(ByVal value As String) As String
+        Return """" & Replace(value, """", """""") & """"
+    End Function
 
     Private Sub ExitToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem2.Click
         Me.Close()

@@ -51,7 +51,7 @@ Friend Module Support
 
     ''' <summary>
     ''' Answers the modal dialogs that open next, in order: a message box by its button text
-    ''' ("Yes", "No", "OK"), the lookup by "row N" or "Cancel", a file dialog by a file path.
+    ''' ("Yes", "No", "OK"), the lookup by "row N" or "Cancel", the CSV file dialog by a file path.
     ''' A dialog with no reply left is closed and recorded as unexpected.
     ''' </summary>
     Friend Sub Answer(ParamArray answers() As String)
@@ -92,10 +92,10 @@ Friend Module Support
             Shown.Add(dialog.Text)
             dialog.Close()
         Else
-            Shown.Add(dialog.Text)
-            Dim fileBox As Control = AllControls(dialog).First(Function(c) TypeOf c Is ComboBox AndAlso c.Name <> "")
+            Dim fileBox As ComboBox = AllControls(dialog).OfType(Of ComboBox)().First(Function(c) c.Text.EndsWith(".csv"))
+            Shown.Add(fileBox.Text)
             fileBox.Text = reply
-            AllControls(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+            AllControls(dialog).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
         End If
     End Sub
 
