@@ -26,7 +26,7 @@ Public Module StartModule
         VarInitial()
 
         dtbranches = getdata(dsnCompType, dsnCompStr, "select brancode,brandesc from adbranches order by brancode")
-        For Each row As DataRow In dtbranches.Select("brancode=" & Val(sBranCode))
+        For Each row As DataRow In GetADBranches(sBranCode).Rows
             sBranDesc = row("brandesc") & ""
         Next
         If args.Length >= 2 Then

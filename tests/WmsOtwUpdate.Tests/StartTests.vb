@@ -16,6 +16,7 @@ Public Class StartTests
             form.cmdNew.PerformClick()
             form.BAdd.PerformClick()
             Assert.Equal("2", form.DataGridView1.Rows(0).Cells("locacode").Value & "")
+            Assert.Empty(Shown)
         End Using
     End Sub
 End Class

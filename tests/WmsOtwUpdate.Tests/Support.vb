@@ -38,9 +38,11 @@ Friend Module Support
     End Function
 
     ''' <summary>
-    ''' Sets the settings as Sub Main does (with the given command line) and shows the screen.
+    ''' Sets the settings as Sub Main does (with the given command line) and shows the screen; a
+    ''' dialog it did not expect is closed and recorded.
     ''' </summary>
     Friend Function OpenForm(ParamArray args() As String) As WmsOtwUpdateForm
+        Answer()
         DLLModule.sLinkDoc = ""
         StartModule.ReadSettings(args)
         Dim form As New WmsOtwUpdateForm
