@@ -109,7 +109,7 @@ Public Class LineEntryTests
             Assert.Equal("", form.corrdesc.Text)
             form.refbrancode.SelectedValue = 2.0
             Answer("row 0")
-            form.h_corrcode.PerformClick()
+            Raise(form.corrcode, "OnKeyDown", New KeyEventArgs(Keys.F2))
             Assert.Equal({"Select acctcode: 1 rows"}, Shown)
             Assert.Equal("V002", form.corrcode.Text)
             Answer("row 1")
