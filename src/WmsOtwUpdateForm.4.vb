@@ -104,7 +104,7 @@ Partial Public Class WmsOtwUpdateForm
             mQuery = "Insert Into glmast" + sYearTag + "(brancode,vochtype,vochno,iscancel,cancuser,cancdttm,entruser,entrdttm) "
             mQuery = mQuery & "Values(" & Val(brancode.Text) & ",'" & Replace(vochtype.Text, "'", "''") & "',"
             mQuery = mQuery & "'" & Replace(vochno.Text, "'", "''") & "',"
-            mQuery = mQuery & "0,'','','" & sUserId & "','" & Format(Now(), "yyyy/MM/dd hh:mm") & "'"
+            mQuery = mQuery & "0,'','','" & sUserId & "','" & Format(Now(), "yyyy/MM/dd HH:mm") & "'"
             mQuery = mQuery & ")"
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
             If (Len(Trim(mErrMessage)) <= 0) Then
@@ -137,7 +137,7 @@ SkipMast:
                 mQuery = mQuery & "tolocation='" & Replace(tolocation.Text, "'", "''") & "',"
                 mQuery = mQuery & "iscancel=0,cancuser='',cancdttm='',"
                 mQuery = mQuery & "updtuser='" & sUserId & "',"
-                mQuery = mQuery & "updtdttm='" & Format(Now(), "yyyy/MM/dd hh:mm") & "' "
+                mQuery = mQuery & "updtdttm='" & Format(Now(), "yyyy/MM/dd HH:mm") & "' "
 
                 mQuery = mQuery & "where vochtype='" & Replace(vochtype.Text, "'", "''") & "' "
                 mQuery = mQuery & "and vochno='" & Replace(vochno.Text, "'", "''") & "' "
