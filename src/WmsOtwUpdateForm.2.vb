@@ -172,7 +172,7 @@ Partial Public Class WmsOtwUpdateForm
 
                 'Display current row
                 mQuery = "select a.* "
-                mQuery = mQuery + "from glmast a "
+                mQuery = mQuery + "from glmast" & sYearTag & " a "
                 mQuery = mQuery + "where "
                 mQuery = mQuery & "a.brancode=" & Val(brancode.Text) & " "
                 mQuery = mQuery + "and a.vochtype='" + EscapeSqlText(Trim(vochtype.Text)) + "' and a.vochno='" + EscapeSqlText(Trim(vochno.Text)) + "' "
@@ -227,7 +227,7 @@ Partial Public Class WmsOtwUpdateForm
             Else
                 If Len(Trim(vochno.Text)) Then
                     mQuery = "select a.* "
-                    mQuery = mQuery + "from glmast a "
+                    mQuery = mQuery + "from glmast" & sYearTag & " a "
                     mQuery = mQuery & "where a.brancode=" & Val(brancode.Text) & " "
                     mQuery = mQuery + "and a.vochtype='" + EscapeSqlText(Trim(vochtype.Text)) + "' and a.vochno='" + EscapeSqlText(Trim(vochno.Text)) + "' "
                     mQuery = mQuery + "order by a.brancode,a.vochtype,a.vochno "
@@ -237,7 +237,7 @@ Partial Public Class WmsOtwUpdateForm
 
                             ' The cancel marker shows only for iscancel above zero; null or zero
                             ' hides it.
-                            isCancel.Visible = IIf(IsDBNull(rsReco.Rows(0)("iscancel")), False, IIf(rsReco.Rows(0)("iscancel") <= 0, False, True))
+                            isCancel.Visible = If(IsDBNull(rsReco.Rows(0)("iscancel")), False, IIf(rsReco.Rows(0)("iscancel") <= 0, False, True))
                             vochno.Text = IIf(IsDBNull(rsReco.Rows(0)("vochno")), "", rsReco.Rows(0)("vochno"))
 
                             If IsDBNull(rsReco.Rows(0)("corrcode")) Then

@@ -40,9 +40,7 @@ Partial Public Class WmsOtwUpdateForm
             If cdt.Rows.Count >= 1 Then
                 ' Only the first matching account is used, and a null description shows as empty.
                 corrdesc.Text = IIf(IsDBNull(cdt.Rows(0)("acctdesc")) = True, "", cdt.Rows(0)("acctdesc"))
-            End If
-        Else
-            If Len(Trim(corrcode.Text)) And AddMode >= 1 Then
+            ElseIf AddMode >= 1 Then
                 MsgBox("Invalid Code, Please re-enter correct one!")
                 corrcode.Focus()
             End If

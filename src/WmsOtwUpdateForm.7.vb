@@ -166,14 +166,14 @@ line2:
         ' The pick quietly does nothing outside add mode or when no reference number is given.
         If AddMode < 1 Then GoTo line1
         If Len(Trim(refno.Text)) = 0 Then GoTo line1
-        If Val(refbrancode.SelectedValue) <= 0 Then MsgBox("Invalid Branch Selection!") : refbrancode.Focus()
+        If Val(refbrancode.SelectedValue) <= 0 Then MsgBox("Invalid Branch Selection!") : refbrancode.Focus() : GoTo line1
         ' Only this exact text picks from PRT vouchers. Any other type text picks from CSL
         ' invoices.
         If trantype.Text = "PURCHASE RETURNS" Then
             rcode = MsgBox("Pick GRN / Purchase ?", MsgBoxStyle.YesNo, "Question")
             If rcode = MsgBoxResult.Yes Then
                 mQuery = "select a.* "
-                mQuery = mQuery & "from glmast a "
+                mQuery = mQuery & "from glmast" & sYearTag & " a "
                 ' A header counts as cancelled only when iscancel is greater than 0. A null flag
                 ' counts as live.
                 mQuery = mQuery & "where (a.iscancel is null or a.iscancel<=0) "
@@ -235,7 +235,7 @@ line2:
             rcode = MsgBox("Pick Invoice ?", MsgBoxStyle.YesNo, "Question")
             If rcode = MsgBoxResult.Yes Then
                 mQuery = "select a.* "
-                mQuery = mQuery & "from glmast a "
+                mQuery = mQuery & "from glmast" & sYearTag & " a "
                 mQuery = mQuery & "where (a.iscancel is null or a.iscancel<=0) "
                 mQuery = mQuery & "and a.brancode=" & Val(refbrancode.SelectedValue) & " "
                 mQuery = mQuery & "and a.vochtype='CSL' and a.vochno='" & Replace(Trim(refno.Text), "'", "''") & "' "
@@ -328,6 +328,7 @@ line1:
                 .WebBrowser1.DocumentText = sHTML
                 ' The report opens modally, so this screen waits until it is closed.
                 .ShowDialog()
+                .Dispose()
             End With
         End If
     End Sub

@@ -29,7 +29,7 @@ Partial Public Class WmsOtwUpdateForm
         sb.Append("<br />")
         sb.Append("<table align='left' cellpadding='5' cellspacing='0' style='font-size: small;'>")
         sb.Append("<tr align='left' valign='top'>")
-        sb.Append("<td width='100px' align='left' valign='top' >Inward Note :</td>")
+        sb.Append("<td width='100px' align='left' valign='top' >Outward Note :</td>")
         sb.Append("<td width='170px' align='left' valign='top' style='border: solid 1px blue;'>")
         sb.Append(vochtype.Text + " - " + vochno.Text)
         sb.Append("</td>")
@@ -366,10 +366,10 @@ Partial Public Class WmsOtwUpdateForm
             ' Only the first matching row is used. A null acctdesc shows as an empty name.
             If dt.Rows.Count >= 1 Then
                 Me.transname.Text = IIf(IsDBNull(dt.Rows(0).Item("acctdesc")) = True, "", dt.Rows(0).Item("acctdesc"))
+            ElseIf AddMode >= VariantType.Null Then
+                MsgBox("Invalid Code, Please re-enter Transporter one!")
+                transcode.Focus()
             End If
-        ElseIf Len(Trim(transcode.Text)) <> 0 And AddMode >= VariantType.Null Then
-            MsgBox("Invalid Code, Please re-enter Transporter one!")
-            transcode.Focus()
         End If
     End Sub
 

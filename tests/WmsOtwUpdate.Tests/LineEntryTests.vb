@@ -105,8 +105,11 @@ Public Class LineEntryTests
             Assert.Equal({"V001", "Acme Supplies"}, {form.corrcode.Text, form.corrdesc.Text})
             form.corrcode.Focus()
             form.corrcode.Text = "NOPE"
+            Answer("OK")
             form.remarks.Focus()
+            Assert.Equal({"Invalid Code, Please re-enter correct one!"}, Shown)
             Assert.Equal("", form.corrdesc.Text)
+            form.corrcode.Text = ""
             form.refbrancode.SelectedValue = 2.0
             Answer("row 0")
             Raise(form.corrcode, "OnKeyDown", New KeyEventArgs(Keys.F2))
@@ -117,6 +120,12 @@ Public Class LineEntryTests
             form.remarks.Focus()
             Assert.Equal({"Select acctcode: 3 rows"}, Shown)
             Assert.Equal({"T001", "Fast Transport"}, {form.transcode.Text, form.transname.Text})
+            form.transcode.Focus()
+            form.transcode.Text = "NOPE"
+            Answer("OK")
+            form.remarks.Focus()
+            Assert.Equal({"Invalid Code, Please re-enter Transporter one!"}, Shown)
+            Assert.Equal("", form.transname.Text)
         End Using
     End Sub
 

@@ -17,6 +17,11 @@ Public Class PickTests
             Assert.Empty(Shown)
             Assert.Equal(0, form.DataGridView1.Rows.Count)
             form.refno.Text = "G001"
+            form.refbrancode.SelectedIndex = -1
+            Answer("OK")
+            form.cmdPick.PerformClick()
+            Assert.Equal({"Invalid Branch Selection!"}, Shown)
+            form.refbrancode.SelectedValue = 1.0
             Answer("Yes")
             form.cmdPick.PerformClick()
             Assert.Equal({"Pick GRN / Purchase ?"}, Shown)
@@ -37,6 +42,29 @@ Public Class PickTests
             Assert.Equal({"Pick Invoice ?"}, Shown)
             Assert.Equal({"IT02 3/0"}, GridLines(form))
             Assert.Equal({"C001", "Best Buyer", "3"}, {form.corrcode.Text, form.corrdesc.Text, form.TotalQty.Text})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WithAYearTagPickAndSaveUseThatYearsTables()
+        ResetDb(Documents)
+        For Each table As String In {"glmast", "wmstran", "ictran", "glaccts", "icitems"}
+            Sql("drop table if exists " & table & "_y")
+            Sql("create table " & table & "_y as select * from " & table)
+        Next
+        Sql("delete from glmast")
+        Using form As WmsOtwUpdateForm = OpenForm()
+            DLLModule.sYearTag = "_y"
+            form.cmdNew.PerformClick()
+            form.refno.Text = "G001"
+            Answer("Yes")
+            form.cmdPick.PerformClick()
+            Assert.Equal({"V001", "Acme Supplies"}, {form.corrcode.Text, form.corrdesc.Text})
+            Answer()
+            form.cmdSav.PerformClick()
+            Assert.Empty(Shown)
+            Assert.Equal({"000001", "V001", "17"}, {form.vochno.Text, form.corrcode.Text, form.TotalQty.Text})
+            Assert.Equal("2", Rows("select count(*) from wmstran_y where vochno='000001'").Rows(0)(0) & "")
         End Using
     End Sub
 

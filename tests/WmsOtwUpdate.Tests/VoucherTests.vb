@@ -153,7 +153,7 @@ Public Class VoucherTests
 
     <Fact>
     Public Sub FindPreviousAndNextLoadVouchersInNumberOrder()
-        ResetDb(Master & "(1,'WOT','000001','2020-01-01','SALES','C001',1,1,'',0),(1,'WOT','000002',curdate(),'SALES','V001',1,1,'',0),(1,'WOT','000003',curdate(),'SALES','C001',1,1,'',0),(2,'WOT','000004',curdate(),'SALES','C001',1,1,'',0)")
+        ResetDb(Master & "(1,'WOT','000001','2020-01-01','SALES','C001',1,1,'',0),(1,'WOT','000002',curdate(),'SALES','V001',1,1,'',0),(1,'WOT','000003',curdate(),'SALES','C001',1,1,'',null),(2,'WOT','000004',curdate(),'SALES','C001',1,1,'',0)")
         Using form As WmsOtwUpdateForm = OpenForm()
             Answer("row 1")
             form.cmdFind.PerformClick()
@@ -162,6 +162,7 @@ Public Class VoucherTests
             Assert.Equal("Acme Supplies", form.corrdesc.Text)
             form.cmdNext.PerformClick()
             Assert.Equal("000003", form.vochno.Text)
+            Assert.True(form.cmdEdt.Enabled)
             form.cmdNext.PerformClick()
             Assert.Equal("000003", form.vochno.Text)
             form.cmdPrev.PerformClick()
