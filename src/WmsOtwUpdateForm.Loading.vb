@@ -38,7 +38,7 @@ Partial Public Class WmsOtwUpdateForm
         End If
 
     End Function
-    Private Sub POUpdtPUR_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub WmsOtwUpdateForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim sCurrVersion As String = ""
         Dim sCurrAssy As String = Me.GetType().Assembly.GetName().Name
         sCurrAssy = sCurrAssy + ".dll"

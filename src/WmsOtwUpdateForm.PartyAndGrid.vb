@@ -73,8 +73,8 @@ Partial Public Class WmsOtwUpdateForm
     End Sub
     Private Sub SetupGridView()
 
-        Dim column As New DataGridViewTextBoxColumn
-        With column
+        Dim tranno As New DataGridViewTextBoxColumn
+        With tranno
             .HeaderText = "#."
             .Name = "tranno"
             .DataPropertyName = "tranno"
@@ -191,8 +191,8 @@ Partial Public Class WmsOtwUpdateForm
             .SortMode = DataGridViewColumnSortMode.NotSortable
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         End With
-        Dim amount As New DataGridViewNumericTextBoxColumn
-        With amount
+        Dim qty As New DataGridViewNumericTextBoxColumn
+        With qty
             .HeaderText = "Quantity"
             .Name = "qty"
             .DataPropertyName = "qty"
@@ -229,7 +229,7 @@ Partial Public Class WmsOtwUpdateForm
             .AllowUserToResizeColumns = True
 
             .Columns.Clear()
-            .Columns.Add(column)
+            .Columns.Add(tranno)
             .Columns.Add(locacode)
             .Columns.Add(locahelp)
             .Columns.Add(itemcode)
@@ -237,7 +237,7 @@ Partial Public Class WmsOtwUpdateForm
             .Columns.Add(refitemcode)
             .Columns.Add(refitemhelp)
             .Columns.Add(itemdesc)
-            .Columns.Add(amount)
+            .Columns.Add(qty)
             .Columns.Add(holdqty)
 
             .Refresh()

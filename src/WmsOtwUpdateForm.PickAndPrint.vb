@@ -41,7 +41,7 @@ line2:
 
     End Sub
 
-    Private Sub POUpdtPUR_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub WmsOtwUpdateForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
     End Sub
 
@@ -49,7 +49,7 @@ line2:
         Me.Close()
     End Sub
 
-    Private Sub CompanyProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompanyProfileToolStripMenuItem.Click
+    Private Sub ExportToExcelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToExcelToolStripMenuItem.Click
         ' Writes the grid's lines to a CSV file: the header texts, then one line per row, with the
         ' lookup button columns left out.
         Dim dlg As New SaveFileDialog
@@ -309,9 +309,9 @@ line1:
         mQuery = mQuery & "where a.brancode=" & Val(brancode.Text) & " "
         mQuery = mQuery & "and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' "
         mQuery = mQuery & "and a.vochno='" & Replace(vochno.Text, "'", "''") & "' "
-        Dim da As New DataTable("RptTable")
-        da = getdata(dsnCompType, dsnCompStr, mQuery)
-        If da.Rows.Count <= 0 Then
+        Dim dt As New DataTable("RptTable")
+        dt = getdata(dsnCompType, dsnCompStr, mQuery)
+        If dt.Rows.Count <= 0 Then
             ' The busy cursor is reset before the message so the screen is not left in the wait
             ' state.
             Me.Cursor = Cursors.Default
@@ -321,10 +321,10 @@ line1:
 
             Me.Cursor = Cursors.Default
             Dim sHTML As String = ""
-            sHTML = ConvertToHtmlFile(da)
+            sHTML = ConvertToHtml(dt)
             Me.Cursor = Cursors.Default
-            Dim X As New ShowHTMLRpt
-            With X
+            Dim rpt As New ShowHTMLRpt
+            With rpt
                 .WebBrowser1.DocumentText = sHTML
                 ' The report opens modally, so this screen waits until it is closed.
                 .ShowDialog()

@@ -8,8 +8,8 @@ Partial Public Class WmsOtwUpdateForm
     ''' field sits in a left or right aligned table, and the breaks after each pair move the next
     ''' pair onto a new line.
     ''' </summary>
-    Private Function ConvertToHtmlFile(ByVal myTable As DataTable) As String
-        ConvertToHtmlFile = ""
+    Private Function ConvertToHtml(ByVal myTable As DataTable) As String
+        ConvertToHtml = ""
 
         Dim sb As New System.Text.StringBuilder()
         sb.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
@@ -208,11 +208,11 @@ Partial Public Class WmsOtwUpdateForm
         sb.Append("<table width='80%' align='left' border='1px' cellpadding='5' cellspacing='0' ")
         sb.Append("style='border: solid 1px Silver; font-size: x-small;'>")
 
-        ' Despite its name, this lists the columns that are printed. Contains does a substring
-        ' match on the whole string, so any column whose upper-cased name appears anywhere in it
-        ' is also printed, for example a column named CODE.
-        Dim mHideColumns As String = ""
-        mHideColumns = "TRANNO,ITEMCODE,ITEMDESC,PKNGUNIT,QTY"
+        ' The columns that are printed. Contains does a substring match on the whole string, so any
+        ' column whose upper-cased name appears anywhere in it is also printed, for example a
+        ' column named CODE.
+        Dim mPrintColumns As String = ""
+        mPrintColumns = "TRANNO,ITEMCODE,ITEMDESC,PKNGUNIT,QTY"
         ' Columns in this list are right-aligned. The same substring matching applies.
         Dim mColumnRight As String = ""
         mColumnRight = "TRANNO,QTY"
@@ -221,7 +221,7 @@ Partial Public Class WmsOtwUpdateForm
         sb.Append("<tr align='center' valign='top'>")
         ' Columns are printed in the table's own column order, not in the order of the list above.
         For i As Integer = 0 To myTable.Columns.Count - 1
-            If mHideColumns.Contains(myTable.Columns(i).ColumnName.ToUpper) Then
+            If mPrintColumns.Contains(myTable.Columns(i).ColumnName.ToUpper) Then
                 sb.Append("<td align='center' valign='top' style='border: solid 1px blue;'>")
                 sb.Append(myTable.Columns(i).ColumnName)
                 sb.Append("</td>")
@@ -232,7 +232,7 @@ Partial Public Class WmsOtwUpdateForm
         For j As Integer = 0 To myTable.Rows.Count - 1
             sb.Append("<tr align='left' valign='top'>")
             For k As Integer = 0 To myTable.Columns.Count - 1
-                If mHideColumns.Contains(myTable.Columns(k).ColumnName.ToUpper) Then
+                If mPrintColumns.Contains(myTable.Columns(k).ColumnName.ToUpper) Then
                     If mColumnRight.Contains(myTable.Columns(k).ColumnName.ToUpper) Then
                         sb.Append("<td align='right' valign='top' style='border: solid 1px blue;'>")
                         sb.Append(myTable.Rows(j)(k))
@@ -290,7 +290,7 @@ Partial Public Class WmsOtwUpdateForm
         sb.Append("</p>")
         sb.Append("</body>")
         sb.Append("</html>")
-        ConvertToHtmlFile = sb.ToString
+        ConvertToHtml = sb.ToString
     End Function
 
 

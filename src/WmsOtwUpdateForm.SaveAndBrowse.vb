@@ -290,10 +290,10 @@ SkipTran:
     End Sub
     Private Sub cmdPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrev.Click
         Dim dt As DataTable
-        Dim l_cust As String
+        Dim l_vochno As String
         Dim pdate As Date
         Me.TabControl1.SelectedTab = TabPage1
-        l_cust = ""
+        l_vochno = ""
         mQuery = "select max(vochno) as vochno From glmast" + sYearTag + " Where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and vochno<'" & Replace(vochno.Text, "'", "''") & "' and brancode=" & Val(brancode.Text) & " "
         If sReportLimitDays <> 0 Then
             pdate = Now.AddDays(-sReportLimitDays)
@@ -303,21 +303,21 @@ SkipTran:
         If dt.Rows.Count <= 0 Then
             Exit Sub
         End If
-        l_cust = IIf(IsDBNull(dt.Rows(0).Item("vochno")) = True, "", dt.Rows(0).Item("vochno"))
-        If Len(Trim(l_cust)) = Nothing Then
+        l_vochno = IIf(IsDBNull(dt.Rows(0).Item("vochno")) = True, "", dt.Rows(0).Item("vochno"))
+        If Len(Trim(l_vochno)) = Nothing Then
             Exit Sub
         End If
-        vochno.Text = l_cust
+        vochno.Text = l_vochno
         AddMode = Nothing
         Call InitReco()
     End Sub
 
     Private Sub cmdNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNext.Click
         Dim dt As DataTable
-        Dim l_cust As String
+        Dim l_vochno As String
         Dim pdate As Date
         Me.TabControl1.SelectedTab = TabPage1
-        l_cust = ""
+        l_vochno = ""
         mQuery = "select min(vochno) as vochno From glmast" + sYearTag + " Where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and vochno>'" & Replace(vochno.Text, "'", "''") & "' and brancode=" & Val(brancode.Text) & " "
         If sReportLimitDays <> 0 Then
             pdate = Now.AddDays(-sReportLimitDays)
@@ -327,11 +327,11 @@ SkipTran:
         If dt.Rows.Count <= 0 Then
             Exit Sub
         End If
-        l_cust = IIf(IsDBNull(dt.Rows(0).Item("vochno")) = True, "", dt.Rows(0).Item("vochno"))
-        If Len(Trim(l_cust)) = Nothing Then
+        l_vochno = IIf(IsDBNull(dt.Rows(0).Item("vochno")) = True, "", dt.Rows(0).Item("vochno"))
+        If Len(Trim(l_vochno)) = Nothing Then
             Exit Sub
         End If
-        vochno.Text = l_cust
+        vochno.Text = l_vochno
         AddMode = Nothing
         Call InitReco()
     End Sub
