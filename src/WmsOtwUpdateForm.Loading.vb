@@ -15,7 +15,7 @@ Partial Public Class WmsOtwUpdateForm
         If hWParam = Keys.Enter Then
             ' The check matches the exact type name, so a control of a derived class with another
             ' name gets the default handling.
-            Select Case Me.ActiveControl.GetType.Name.Trim.ToString.ToUpper
+            Select Case Me.ActiveControl.GetType.Name.ToUpper
                 Case "NumericUpDown".ToUpper, "TextBox".ToUpper, "RadioButton".ToUpper,
                      "DateTimePicker".ToUpper, "ComboBox".ToUpper, "Checkbox".ToUpper,
                      "TabControl".ToUpper
@@ -218,7 +218,7 @@ Partial Public Class WmsOtwUpdateForm
             If CurRec <= 0 Then
                 If AddMode = VariantType.Null Then
                     vochno.Text = "**NEW**"
-                    vochdate.Value = Format(mCurrDate, sDTDefaultFMT).ToString
+                    vochdate.Value = Format(mCurrDate, sDTDefaultFMT)
                     BindBranches()
                     ' A new voucher takes the current branch as its reference branch by default.
                     refbrancode.SelectedValue = Val(brancode.Text)
@@ -250,7 +250,7 @@ Partial Public Class WmsOtwUpdateForm
                             remarks.Text = IIf(IsDBNull(rsReco.Rows(0)("remarks")), "", rsReco.Rows(0)("remarks"))
                             If IsDBNull(rsReco.Rows(0)("vochdate")) Then
                             Else
-                                vochdate.Value = Format(rsReco.Rows(0)("vochdate"), sDTDefaultFMT).ToString
+                                vochdate.Value = Format(rsReco.Rows(0)("vochdate"), sDTDefaultFMT)
                             End If
 
                             If IsDBNull(rsReco.Rows(0)("trantype")) Then
@@ -265,24 +265,24 @@ Partial Public Class WmsOtwUpdateForm
 
                             If IsDBNull(rsReco.Rows(0)("transcode")) Then
                             Else
-                                transcode.Text = (rsReco.Rows(0)("transcode"))
+                                transcode.Text = rsReco.Rows(0)("transcode")
                             End If
                             If IsDBNull(rsReco.Rows(0)("vehicleno")) Then
                             Else
-                                vehicleno.Text = (rsReco.Rows(0)("vehicleno"))
+                                vehicleno.Text = rsReco.Rows(0)("vehicleno")
                             End If
                             If IsDBNull(rsReco.Rows(0)("transcontact")) Then
                             Else
-                                transcontact.Text = (rsReco.Rows(0)("transcontact"))
+                                transcontact.Text = rsReco.Rows(0)("transcontact")
                             End If
 
                             If IsDBNull(rsReco.Rows(0)("fromlocation")) Then
                             Else
-                                fromlocation.Text = (rsReco.Rows(0)("fromlocation"))
+                                fromlocation.Text = rsReco.Rows(0)("fromlocation")
                             End If
                             If IsDBNull(rsReco.Rows(0)("tolocation")) Then
                             Else
-                                tolocation.Text = (rsReco.Rows(0)("tolocation"))
+                                tolocation.Text = rsReco.Rows(0)("tolocation")
                             End If
                             If IsDBNull(rsReco.Rows(0)("refbrancode")) Then
                             Else

@@ -146,7 +146,6 @@ Partial Public Class WmsOtwUpdateForm
         misErrors = vbEmpty
         If AddMode = vbEmpty Then
             mDateV = vochdate.Value
-            maxpd = ""
             ' The highest posted date across setup rows marks the end of the closed periods. An
             ' empty result means nothing is posted, so cancelling is allowed.
             maxpd = getitem(dsnCompType, dsnCompStr, "select max(postdate) as postdate from adsetup ")

@@ -53,7 +53,7 @@ Partial Public Class WmsOtwUpdateForm
         With DataGridView1
             ' The new line number is the current row count plus one, so three rows give 4. Because
             ' AllowUserToAddRows is False, there is no placeholder row in the count.
-            .Rows.Add(New Object() {Val(DataGridView1.Rows.Count.ToString) + 1.0})
+            .Rows.Add(New Object() {DataGridView1.Rows.Count + 1.0})
             ' Rows.Count - 1 is the row just added, which holds only because the grid has no
             ' new-row placeholder.
             .Rows(DataGridView1.Rows.Count - 1).Cells("locacode").Value = mlocacode_defa.ToString

@@ -86,7 +86,6 @@ line2:
 
         ' The branch can only be switched while browsing, never during add or edit.
         If AddMode <= 0 Then
-            dbbranch = ""
             dbbranch = HelpShow("brancode", Me.Name, brancode.Text, "brancode", Val(brancode.Text), "")
             ' An empty help result leaves the current branch unchanged.
             If Len(Trim(dbbranch)) > 0 Then
@@ -309,8 +308,7 @@ line1:
         mQuery = mQuery & "where a.brancode=" & Val(brancode.Text) & " "
         mQuery = mQuery & "and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' "
         mQuery = mQuery & "and a.vochno='" & Replace(vochno.Text, "'", "''") & "' "
-        Dim dt As New DataTable("RptTable")
-        dt = getdata(dsnCompType, dsnCompStr, mQuery)
+        Dim dt As DataTable = getdata(dsnCompType, dsnCompStr, mQuery)
         If dt.Rows.Count <= 0 Then
             ' The busy cursor is reset before the message so the screen is not left in the wait
             ' state.
@@ -320,9 +318,7 @@ line1:
         Else
 
             Me.Cursor = Cursors.Default
-            Dim sHTML As String = ""
-            sHTML = ConvertToHtml(dt)
-            Me.Cursor = Cursors.Default
+            Dim sHTML As String = ConvertToHtml(dt)
             Dim rpt As New ShowHTMLRpt
             With rpt
                 .WebBrowser1.DocumentText = sHTML

@@ -9,8 +9,6 @@ Partial Public Class WmsOtwUpdateForm
     ''' pair onto a new line.
     ''' </summary>
     Private Function ConvertToHtml(ByVal myTable As DataTable) As String
-        ConvertToHtml = ""
-
         Dim sb As New System.Text.StringBuilder()
         sb.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
         sb.Append("<head>")
@@ -211,11 +209,9 @@ Partial Public Class WmsOtwUpdateForm
         ' The columns that are printed. Contains does a substring match on the whole string, so any
         ' column whose upper-cased name appears anywhere in it is also printed, for example a
         ' column named CODE.
-        Dim mPrintColumns As String = ""
-        mPrintColumns = "TRANNO,ITEMCODE,ITEMDESC,PKNGUNIT,QTY"
+        Dim mPrintColumns As String = "TRANNO,ITEMCODE,ITEMDESC,PKNGUNIT,QTY"
         ' Columns in this list are right-aligned. The same substring matching applies.
-        Dim mColumnRight As String = ""
-        mColumnRight = "TRANNO,QTY"
+        Dim mColumnRight As String = "TRANNO,QTY"
 
 
         sb.Append("<tr align='center' valign='top'>")
@@ -259,7 +255,7 @@ Partial Public Class WmsOtwUpdateForm
         sb.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
         sb.Append("</td>")
         sb.Append("<td align='right' valign='top' style='border: solid 1px black;'>")
-        sb.Append((TotalQty.Text))
+        sb.Append(TotalQty.Text)
         sb.Append("</td>")
         sb.Append("</tr>")
         sb.Append("</table>")

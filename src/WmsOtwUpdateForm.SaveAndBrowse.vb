@@ -4,50 +4,41 @@ Partial Public Class WmsOtwUpdateForm
 
     Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSav.Click
         Call RefrTotal()
-        misErrors = Nothing
+        misErrors = vbEmpty
         Dim xAction As String
-        Dim xPasteTranDate As Date
-        Dim lena As Microsoft.VisualBasic.VariantType
-        Dim lenb As Microsoft.VisualBasic.VariantType
-        Dim lenc As Microsoft.VisualBasic.VariantType
-        Dim lend As Microsoft.VisualBasic.VariantType
-        Dim lene As Microsoft.VisualBasic.VariantType
-        Dim lenf As Microsoft.VisualBasic.VariantType
-        Dim leng As Microsoft.VisualBasic.VariantType
         Dim l_row As Integer
-        Dim l_qty As Microsoft.VisualBasic.VariantType
         Dim L_Sno As Integer
-        Dim l_pcent As Double
+        Dim l_qty As Double
         Dim mtmp As String
 
 
         If misErrors <= 0 And IsDBNull(vochdate.Value) = True Then
-            lena = MsgBox("Date not properly entered!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Date not properly entered!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
 
         If misErrors <= 0 And DataGridView1.Rows.Count <= 0 Then
-            lenb = MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
         If misErrors <= 0 And Len(Trim(corrcode.Text)) <= 0 Then
-            lenc = MsgBox("Invalid Party Code, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Invalid Party Code, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
 
         If misErrors <= 0 And Len(Trim(trantype.Text)) <= 0 Then
-            lend = MsgBox("Invalid Inward Type, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Invalid Inward Type, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
 
         If misErrors <= 0 And Len(Trim(stocktypedesc.Text)) <= 0 Then
-            lene = MsgBox("Invalid Stock Type, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Invalid Stock Type, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
 
         If misErrors <= 0 Then
             If Len(Trim(refno.Text)) > 0 And Val(refbrancode.SelectedValue) <= 0 Then
-                lenf = MsgBox("Invalid Document Branch Selected, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
+                MsgBox("Invalid Document Branch Selected, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
                 misErrors = misErrors + 1
             End If
         End If
@@ -55,10 +46,9 @@ Partial Public Class WmsOtwUpdateForm
         If misErrors > 0 Then
             vochdate.Focus()
         Else
-            xPasteTranDate = vochdate.Value
             Dim result As Boolean = ChckPerd(vochdate.Value)
             If result = False Then
-                leng = MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
+                MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
                 misErrors = misErrors + 1
             End If
 
@@ -75,7 +65,7 @@ Partial Public Class WmsOtwUpdateForm
                 End If
                 'If for some reason Hold qty exceeds the actual qty , no saving will be processed
                 If Val(DataGridView1.Rows(l_row).Cells("holdqty").Value) > Abs(Val(DataGridView1.Rows(l_row).Cells("qty").Value)) Then
-                    l_qty = MsgBox("Hold Quantity cannot be exceed to Actual Quantity, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
+                    MsgBox("Hold Quantity cannot be exceed to Actual Quantity, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
                     misErrors = misErrors + 1
                     Exit For
                 End If
@@ -91,7 +81,7 @@ Partial Public Class WmsOtwUpdateForm
             End If
 
             txtMessage.Text = ""
-            misErrors = Nothing
+            misErrors = vbEmpty
             mErrMessage = ""
 
             ''Update Master Table Here
@@ -116,7 +106,7 @@ Partial Public Class WmsOtwUpdateForm
 SkipMast:
             If Len(Trim(mErrMessage)) <= 0 Then
                 mQuery = "Update glmast" + sYearTag + " Set "
-                mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
                 mQuery = mQuery & "trantype='" & Replace(trantype.Text, "'", "''") & "',"
                 mQuery = mQuery & "corrcode='" & Replace(corrcode.Text, "'", "''") & "',"
                 mQuery = mQuery & "corrdesc='" & Replace(corrdesc.Text, "'", "''") & "',"
@@ -128,7 +118,7 @@ SkipMast:
                     mQuery = mQuery & "stocktypecode=" & Val(stocktypedesc.SelectedValue) & ","
                 End If
                 mQuery = mQuery & "refno='" & Replace(refno.Text, "'", "") & "',"
-                mQuery = mQuery & "refdate='" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                mQuery = mQuery & "refdate='" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
                 mQuery = mQuery & "refbrancode=" & Val(refbrancode.SelectedValue) & ","
                 mQuery = mQuery & "transcode='" & Replace(transcode.Text, "'", "''") & "',"
                 mQuery = mQuery & "vehicleno='" & Replace(vehicleno.Text, "'", "''") & "',"
@@ -163,13 +153,13 @@ SkipMast:
                     If IsDBNull(DataGridView1.Rows(L_Sno).Cells("itemcode").Value) Then
                         Continue For
                     End If
-                    l_pcent = 0
+                    l_qty = 0
                     If IsDBNull(DataGridView1.Rows(L_Sno).Cells("qty").Value) Then
                     Else
-                        l_pcent = Math.Abs(Val(DataGridView1.Rows(L_Sno).Cells("qty").Value))
+                        l_qty = Math.Abs(Val(DataGridView1.Rows(L_Sno).Cells("qty").Value))
                     End If
 
-                    If Len(Trim(DataGridView1.Rows(L_Sno).Cells("itemcode").Value)) <> 0 And l_pcent <> 0 Then
+                    If Len(Trim(DataGridView1.Rows(L_Sno).Cells("itemcode").Value)) <> 0 And l_qty <> 0 Then
                         mtranno = mtranno + 1
                         mQuery = "brancode=" & Val(brancode.Text) & " and vochtype='" & Replace(Trim(vochtype.Text), "'", "''") & "' "
                         mQuery = mQuery & "and vochno='" & Replace(Trim(vochno.Text), "'", "''") & "' "
@@ -179,7 +169,7 @@ SkipMast:
                         End If
                         mQuery = "Insert Into wmstran" + sYearTag + "(brancode,vochtype,vochno,vochdate,tranno,consqty,retqty,balqty,iscancel) "
                         mQuery = mQuery & "Values(" & Val(brancode.Text) & ",'" & Replace(vochtype.Text, "'", "''") & "','" & Replace(vochno.Text, "'", "''") & "',"
-                        mQuery = mQuery & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                        mQuery = mQuery & "'" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
                         mQuery = mQuery & "" & mtranno & ",0,0,0,0"
                         mQuery = mQuery & ")"
 
@@ -189,7 +179,7 @@ SkipMast:
                         End If
 SkipTran:
                         mQuery = "update wmstran" + sYearTag + " set "
-                        mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                        mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
                         If IsDBNull(DataGridView1.Rows(L_Sno).Cells("locacode").Value) Then
                             mQuery = mQuery & "locacode=0,"
                         Else
@@ -227,7 +217,6 @@ SkipTran:
             End If
             If Len(Trim(mErrMessage)) <= 0 Then
                 If Len(xAction) > 0 Then
-                    mtmp = ""
                     mtmp = exec_sql(dsnCompType, dsnCompStr, xAction)
                     If Len(Trim(mtmp)) > 0 Then
                         mQuery = "update wmstran set iscancel=0 "
@@ -263,7 +252,7 @@ SkipTran:
                 MsgBox("Saving Failed ...... " & Trim(mErrMessage))
             Else
                 mCurrDate = vochdate.Value
-                AddMode = Nothing
+                AddMode = vbEmpty
                 CurRec = VariantType.Null
                 Call RefrForm()
                 ActiForm()
@@ -272,8 +261,8 @@ SkipTran:
     End Sub
 
     Private Sub cmdrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRev.Click
-        CurRec = Nothing
-        AddMode = Nothing
+        CurRec = vbEmpty
+        AddMode = vbEmpty
         InitReco()
     End Sub
 
@@ -281,11 +270,11 @@ SkipTran:
         Dim help As String
         Me.TabControl1.SelectedTab = TabPage1
         help = HelpShow("vochno", Me.Name, vochtype.Text, "vochno", brancode.Text, "")
-        If Len(Trim(help)) = Nothing Then Exit Sub
+        If Len(Trim(help)) = 0 Then Exit Sub
 
         vochno.Text = help
 
-        AddMode = Nothing
+        AddMode = vbEmpty
         Call InitReco()
     End Sub
     Private Sub cmdPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrev.Click
@@ -293,7 +282,6 @@ SkipTran:
         Dim l_vochno As String
         Dim pdate As Date
         Me.TabControl1.SelectedTab = TabPage1
-        l_vochno = ""
         mQuery = "select max(vochno) as vochno From glmast" + sYearTag + " Where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and vochno<'" & Replace(vochno.Text, "'", "''") & "' and brancode=" & Val(brancode.Text) & " "
         If sReportLimitDays <> 0 Then
             pdate = Now.AddDays(-sReportLimitDays)
@@ -304,11 +292,11 @@ SkipTran:
             Exit Sub
         End If
         l_vochno = IIf(IsDBNull(dt.Rows(0).Item("vochno")) = True, "", dt.Rows(0).Item("vochno"))
-        If Len(Trim(l_vochno)) = Nothing Then
+        If Len(Trim(l_vochno)) = 0 Then
             Exit Sub
         End If
         vochno.Text = l_vochno
-        AddMode = Nothing
+        AddMode = vbEmpty
         Call InitReco()
     End Sub
 
@@ -317,7 +305,6 @@ SkipTran:
         Dim l_vochno As String
         Dim pdate As Date
         Me.TabControl1.SelectedTab = TabPage1
-        l_vochno = ""
         mQuery = "select min(vochno) as vochno From glmast" + sYearTag + " Where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and vochno>'" & Replace(vochno.Text, "'", "''") & "' and brancode=" & Val(brancode.Text) & " "
         If sReportLimitDays <> 0 Then
             pdate = Now.AddDays(-sReportLimitDays)
@@ -328,11 +315,11 @@ SkipTran:
             Exit Sub
         End If
         l_vochno = IIf(IsDBNull(dt.Rows(0).Item("vochno")) = True, "", dt.Rows(0).Item("vochno"))
-        If Len(Trim(l_vochno)) = Nothing Then
+        If Len(Trim(l_vochno)) = 0 Then
             Exit Sub
         End If
         vochno.Text = l_vochno
-        AddMode = Nothing
+        AddMode = vbEmpty
         Call InitReco()
     End Sub
 End Class
