@@ -5,9 +5,6 @@ Imports iTextSharp.text.pdf
 Partial Public Class WmsOtwUpdateForm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents NewButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents SaveButton As System.Windows.Forms.ToolStripButton
-
     Private Sub ActiForm()
 
         TabControl1.SelectedTab = TabPage1

@@ -328,7 +328,7 @@ Partial Public Class WmsOtwUpdateForm
 
 #End Region
 
-#Region " Transporter One "
+#Region " Transporter "
 
     Private Sub h_transcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles h_transcode.Click
         If AddMode < VariantType.Null Then Exit Sub
