@@ -291,7 +291,7 @@ Partial Class WmsOtwUpdateForm
         Me.HoldQuantityLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.HoldQuantityLabel.ForeColor = System.Drawing.Color.Maroon
         Me.HoldQuantityLabel.Location = New System.Drawing.Point(647, 5)
-        Me.HoldQuantityLabel.Name = "txtholdqty"
+        Me.HoldQuantityLabel.Name = "HoldQuantityLabel"
         Me.HoldQuantityLabel.Size = New System.Drawing.Size(161, 20)
         Me.HoldQuantityLabel.TabIndex = 497
         Me.HoldQuantityLabel.Text = "HOLD QUANTITY :"
@@ -436,7 +436,7 @@ Partial Class WmsOtwUpdateForm
         Me.TotalQty.ForeColor = System.Drawing.Color.Black
         Me.TotalQty.Location = New System.Drawing.Point(520, 29)
         Me.TotalQty.MaxLength = 20
-        Me.TotalQty.Name = "tqty"
+        Me.TotalQty.Name = "TotalQty"
         Me.TotalQty.ReadOnly = True
         Me.TotalQty.Size = New System.Drawing.Size(104, 22)
         Me.TotalQty.TabIndex = 279
@@ -737,7 +737,7 @@ Partial Class WmsOtwUpdateForm
         '
         Me.RefNoLabel.AutoSize = True
         Me.RefNoLabel.Location = New System.Drawing.Point(32, 89)
-        Me.RefNoLabel.Name = "txtrefno"
+        Me.RefNoLabel.Name = "RefNoLabel"
         Me.RefNoLabel.Size = New System.Drawing.Size(60, 13)
         Me.RefNoLabel.TabIndex = 307
         Me.RefNoLabel.Text = "Ref Bill No."
