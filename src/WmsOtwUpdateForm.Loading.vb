@@ -192,7 +192,7 @@ Partial Public Class WmsOtwUpdateForm
 
     End Sub
     Private Sub RefrForm() 'Refresh mode
-        Dim dtcorrname, dtchk As DataTable
+        Dim dttransname, dtchk As DataTable
         Dim rsReco As DataTable
 
         '//Display/Refresh item 
@@ -308,10 +308,10 @@ Partial Public Class WmsOtwUpdateForm
 
         transname.Text = ""
         mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode='" & EscapeSqlText(transcode.Text) & "' "
-        dtcorrname = getdata(dsnCompType, dsnCompStr, mQuery)
+        dttransname = getdata(dsnCompType, dsnCompStr, mQuery)
 
-        If dtcorrname.Rows.Count >= 1 Then
-            transname.Text = IIf(IsDBNull(dtcorrname.Rows(0)("acctdesc")), "", dtcorrname.Rows(0)("acctdesc"))
+        If dttransname.Rows.Count >= 1 Then
+            transname.Text = IIf(IsDBNull(dttransname.Rows(0)("acctdesc")), "", dttransname.Rows(0)("acctdesc"))
         End If
 
         ' An unknown type keeps the labels set for the last voucher.

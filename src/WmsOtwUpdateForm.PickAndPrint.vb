@@ -156,11 +156,11 @@ line2:
         Dim dbacct As DataTable
         Dim dbitem As DataTable
         Dim dbgrn As DataTable
-        Dim tranno As Integer
+        Dim l_row As Integer
         Dim dbinv As DataTable
         Dim dbitem1 As DataTable
         Dim dbacct1 As DataTable
-        Dim tranno1 As Integer
+        Dim l_row1 As Integer
 
         ' The pick quietly does nothing outside add mode or when no reference number is given.
         If AddMode < 1 Then GoTo line1
@@ -211,18 +211,18 @@ line2:
                 ' The array is positional, so its order must follow the grid's column order from
                 ' SetupGridView. The blank strings fill columns this pick does not load, and lines
                 ' with a null item code are skipped.
-                For tranno = 0 To dbitem.Rows.Count - 1
-                    If Not IsDBNull(dbitem.Rows(tranno)("itemcode")) Then
+                For l_row = 0 To dbitem.Rows.Count - 1
+                    If Not IsDBNull(dbitem.Rows(l_row)("itemcode")) Then
                         Dim istr As String()
-                        istr = {IIf(IsDBNull(dbitem.Rows(tranno)("tranno")), 0, dbitem.Rows(tranno)("tranno")), _
-                        IIf(IsDBNull(dbitem.Rows(tranno)("locacode")), " ", dbitem.Rows(tranno)("locacode")), _
+                        istr = {IIf(IsDBNull(dbitem.Rows(l_row)("tranno")), 0, dbitem.Rows(l_row)("tranno")), _
+                        IIf(IsDBNull(dbitem.Rows(l_row)("locacode")), " ", dbitem.Rows(l_row)("locacode")), _
                         "", _
-                        IIf(IsDBNull(dbitem.Rows(tranno)("itemcode")), " ", dbitem.Rows(tranno)("itemcode")), _
+                        IIf(IsDBNull(dbitem.Rows(l_row)("itemcode")), " ", dbitem.Rows(l_row)("itemcode")), _
                         "", _
-                        IIf(IsDBNull(dbitem.Rows(tranno)("refitemcode")), " ", dbitem.Rows(tranno)("refitemcode")), _
+                        IIf(IsDBNull(dbitem.Rows(l_row)("refitemcode")), " ", dbitem.Rows(l_row)("refitemcode")), _
                         "", _
-                        IIf(IsDBNull(dbitem.Rows(tranno)("itemdesc")), " ", dbitem.Rows(tranno)("itemdesc")), _
-                        IIf(IsDBNull(dbitem.Rows(tranno)("qty")), 0, dbitem.Rows(tranno)("qty")), 0}
+                        IIf(IsDBNull(dbitem.Rows(l_row)("itemdesc")), " ", dbitem.Rows(l_row)("itemdesc")), _
+                        IIf(IsDBNull(dbitem.Rows(l_row)("qty")), 0, dbitem.Rows(l_row)("qty")), 0}
                         DataGridView1.Rows.Add(istr)
                     End If
                 Next
@@ -260,18 +260,18 @@ line2:
                 mQuery = mQuery & "and b.vochno='" & Replace(Trim(refno.Text), "'", "''") & "' "
                 mQuery = mQuery & "order by b.tranno "
                 dbitem1 = getdata(dsnCompType, dsnCompStr, mQuery)
-                For tranno1 = 0 To dbitem1.Rows.Count - 1
-                    If Not IsDBNull(dbitem1.Rows(tranno1)("itemcode")) Then
+                For l_row1 = 0 To dbitem1.Rows.Count - 1
+                    If Not IsDBNull(dbitem1.Rows(l_row1)("itemcode")) Then
                         Dim istr1 As String()
-                        istr1 = {IIf(IsDBNull(dbitem1.Rows(tranno1)("tranno")), 0, dbitem1.Rows(tranno1)("tranno")), _
-                        IIf(IsDBNull(dbitem1.Rows(tranno1)("locacode")), " ", dbitem1.Rows(tranno1)("locacode")), _
+                        istr1 = {IIf(IsDBNull(dbitem1.Rows(l_row1)("tranno")), 0, dbitem1.Rows(l_row1)("tranno")), _
+                        IIf(IsDBNull(dbitem1.Rows(l_row1)("locacode")), " ", dbitem1.Rows(l_row1)("locacode")), _
                         "", _
-                        IIf(IsDBNull(dbitem1.Rows(tranno1)("itemcode")), " ", dbitem1.Rows(tranno1)("itemcode")), _
+                        IIf(IsDBNull(dbitem1.Rows(l_row1)("itemcode")), " ", dbitem1.Rows(l_row1)("itemcode")), _
                         "", _
-                        IIf(IsDBNull(dbitem1.Rows(tranno1)("refitemcode")), " ", dbitem1.Rows(tranno1)("refitemcode")), _
+                        IIf(IsDBNull(dbitem1.Rows(l_row1)("refitemcode")), " ", dbitem1.Rows(l_row1)("refitemcode")), _
                         "", _
-                        IIf(IsDBNull(dbitem1.Rows(tranno1)("itemdesc")), " ", dbitem1.Rows(tranno1)("itemdesc")), _
-                        IIf(IsDBNull(dbitem1.Rows(tranno1)("qty")), 0, dbitem1.Rows(tranno1)("qty")), 0}
+                        IIf(IsDBNull(dbitem1.Rows(l_row1)("itemdesc")), " ", dbitem1.Rows(l_row1)("itemdesc")), _
+                        IIf(IsDBNull(dbitem1.Rows(l_row1)("qty")), 0, dbitem1.Rows(l_row1)("qty")), 0}
                         DataGridView1.Rows.Add(istr1)
                     End If
                 Next
